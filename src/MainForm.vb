@@ -124,10 +124,13 @@ Public Class MainForm
         Next i
         ' On a mismatch nothing is shown or stored.
         If (RxBuf(RsCn - 2) = VerifyVal) Then
-            RsTextBox.Text = ""
+            ' The text is built first and set once: Mono's TextBox measures its whole line on
+            ' every change, which made a 4104-byte frame take minutes.
+            Dim RsText As String = ""
             For i = 0 To RsCn - 1
-                RsTextBox.Text &= String.Format("{0:X2}", RxBuf(i)) & " "
+                RsText &= String.Format("{0:X2}", RxBuf(i)) & " "
             Next i
+            RsTextBox.Text = RsText
             Select Case RxBuf(5)
                 Case &H21 '&H01,扫描，设置设备返回0x21
                     ' &HFF marks that no scan is running. A single test reply pops up a message,
