@@ -91,8 +91,8 @@ Public Class MainFormTests
         Assert.Equal("02 00 09 01 EE 21 01 C6 03 ", Text("TxTextBox"))
         L.Send(Line.Reply(7, &H21, 7))
         Assert.Equal("找到  7 号设备~！", L.Answer())
+        L.WaitFor(Function() Text("LedIDText") = "7")
         Assert.Equal("找到  7 号设备~！", Status(2).Text)
-        Assert.Equal("7", Text("LedIDText"))
         Assert.Equal(Hex(Line.Reply(7, &H21, 7)), Text("RsTextBox"))
     End Sub
 
