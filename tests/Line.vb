@@ -12,6 +12,7 @@ Public Class Line
     Public ReadOnly Received As New List(Of Byte)
     Private ReadOnly Socat As Process
     Private ReadOnly FarEnd As FileStream
+    Private ReadOnly Reader As Thread
     Private Host As Control
 
     Public Sub New()
@@ -23,16 +24,20 @@ Public Class Line
             Waited += 1
         Loop
         FarEnd = New FileStream(Dir & "/far", FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
-        Dim Reader As New Thread(Sub()
-                                     Dim Buffer(8191) As Byte
-                                     Dim Count As Integer = FarEnd.Read(Buffer, 0, Buffer.Length)
-                                     Do While Count > 0
-                                         SyncLock Received
-                                             Received.AddRange(Buffer.Take(Count))
-                                         End SyncLock
-                                         Count = FarEnd.Read(Buffer, 0, Buffer.Length)
-                                     Loop
-                                 End Sub)
+        Reader = New Thread(Sub()
+                                Dim Buffer(8191) As Byte
+                                Try
+                                    Dim Count As Integer = FarEnd.Read(Buffer, 0, Buffer.Length)
+                                    Do While Count > 0
+                                        SyncLock Received
+                                            Received.AddRange(Buffer.Take(Count))
+                                        End SyncLock
+                                        Count = FarEnd.Read(Buffer, 0, Buffer.Length)
+                                    Loop
+                                Catch ex As IOException
+                                    ' The line ends when socat is stopped.
+                                End Try
+                            End Sub)
         Reader.IsBackground = True
         Reader.Start()
         Dim Ready As New ManualResetEvent(False)
@@ -119,6 +124,7 @@ Public Class Line
     Public Sub Dispose() Implements IDisposable.Dispose
         Host.BeginInvoke(New Action(AddressOf Application.ExitThread))
         Socat.Kill()
+        Reader.Join(5000)
         Directory.Delete(Dir, True)
     End Sub
 End Class

@@ -113,7 +113,7 @@ Public Class MainFormTests
         End SyncLock
         Threading.Thread.Sleep(300)
         Assert.Equal(0, L.Received.Count)
-        Assert.Equal(1, L.Run(Function() Application.OpenForms.Count))
+        Assert.Equal(0, L.Run(Function() Application.OpenForms.Cast(Of Form).Count(Function(F) Not TypeOf F Is MainForm)))
     End Sub
 
     <Fact>
@@ -280,7 +280,7 @@ Public Class MainFormTests
         L.WaitFor(Function() Status(2).Text = " 无有效命令的完整数据包 ")
         Assert.Equal(Hex(Split), Text("RsTextBox"))
         Assert.Equal("255", Text("LedIDText"))
-        Assert.Equal(1, L.Run(Function() Application.OpenForms.Count))
+        Assert.Equal(0, L.Run(Function() Application.OpenForms.Cast(Of Form).Count(Function(F) Not TypeOf F Is MainForm)))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
