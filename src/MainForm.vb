@@ -125,7 +125,7 @@ Public Class MainForm
         ' On a mismatch nothing is shown or stored.
         If (RxBuf(RsCn - 2) = VerifyVal) Then
             ' The text is built first and set once: Mono's TextBox measures its whole line on
-            ' every change, which made a 4104-byte frame take minutes.
+            ' every change, which would make a 4104-byte frame take minutes.
             Dim RsText As String = ""
             For i = 0 To RsCn - 1
                 RsText &= String.Format("{0:X2}", RxBuf(i)) & " "
@@ -639,10 +639,12 @@ Public Class MainForm
         Txbuf(TxLen - 2) = VerifyVal
         Txbuf(TxLen - 1) = 3
 
-        TxTextBox.Text = ""
+        ' Set once, as in RxSub: a 256 x 64 image gives 2064 bytes.
+        Dim TxText As String = ""
         For i = 0 To TxLen - 1
-            TxTextBox.Text &= String.Format("{0:X2}", Txbuf(i)) & " "
+            TxText &= String.Format("{0:X2}", Txbuf(i)) & " "
         Next
+        TxTextBox.Text = TxText
         RsTextBox.Text = ""
         Try
             ZaldarenSerialPort.Write(Txbuf, 0, TxLen)

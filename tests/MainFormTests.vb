@@ -227,6 +227,16 @@ Public Class MainFormTests
             Assert.Equal(Dots, Frame.Skip(14).Take(128))
             Assert.Equal(Frame.Skip(1).Take(141).Aggregate(Function(A, B) A Xor B), Frame(142))
         Next
+        Dim Whole As New Bitmap(256, 64)
+        Whole.SetPixel(255, 63, Color.Red)
+        SetText("XstTextBox", "0")
+        SetText("WDTextBox", "256")
+        SetText("HTTextBox", "64")
+        L.Run(Sub() CType(Find("DotPictureBox"), PictureBox).Image = Whole)
+        Click("SendDotBtn")
+        Dim Largest() As Byte = L.Take(2064)
+        Assert.Equal(New Byte() {0, 0, 32, 64}, Largest.Skip(10).Take(4))
+        Assert.Equal(1, Largest(2061))
         Click("ClsDotBtn")
         Assert.Equal(New Byte() {2, 0, 9, &HFF, &HEE, &H40, 0, &H58, 3}, L.Take(9))
     End Sub
