@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Threading
-
 ''' <summary>
 ''' A socat line whose far end the tests read and write, and a UI thread with a message loop on
 ''' which each test's MainForm lives.

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Each job of MainForm, clicked as a user does, with its port open on the line whose far end the
 ''' test reads and writes.
@@ -107,11 +105,11 @@ Public Class MainFormTests
         L.Send(Line.Reply(1, &H21, 1))
         L.WaitFor(Function() Status(2).Text = " 1 ")
         Click("SanFindBtn")
-        Threading.Thread.Sleep(300)
+        Thread.Sleep(300)
         SyncLock L.Received
             L.Received.Clear()
         End SyncLock
-        Threading.Thread.Sleep(300)
+        Thread.Sleep(300)
         Assert.Equal(0, L.Received.Count)
         Assert.Equal(0, L.Run(Function() Application.OpenForms.Cast(Of Form).Count(Function(F) Not TypeOf F Is MainForm)))
     End Sub
@@ -282,10 +280,10 @@ Public Class MainFormTests
         Dim BadChecksum() As Byte = Line.Reply(9, &H21, 9)
         BadChecksum(7) = BadChecksum(7) Xor 1
         L.Send(BadChecksum)
-        Threading.Thread.Sleep(300)
+        Thread.Sleep(300)
         Dim Split() As Byte = Line.Reply(9, &H55, 1, 2)
         L.Send(Split.Take(4).ToArray())
-        Threading.Thread.Sleep(100)
+        Thread.Sleep(100)
         L.Send(Split.Skip(4).ToArray())
         L.WaitFor(Function() Status(2).Text = " 无有效命令的完整数据包 ")
         Assert.Equal(Hex(Split), Text("RsTextBox"))
