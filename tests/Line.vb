@@ -96,11 +96,17 @@ Public Class Line
     Public Shared Function Reply(ByVal Id As Byte, ByVal Command As Byte, ByVal ParamArray Data() As Byte) As Byte()
         Dim Bytes As New List(Of Byte) From {2, 0, 0, &HEE, Id, Command}
         Bytes.AddRange(Data)
-        Bytes(1) = (Bytes.Count + 2) \ &H100
-        Bytes(2) = (Bytes.Count + 2) Mod &H100
-        Bytes.Add(Bytes.Skip(1).Aggregate(Function(A, B) A Xor B))
-        Bytes.Add(3)
-        Return Bytes.ToArray()
+        Bytes.AddRange({0, 3})
+        Bytes(1) = Bytes.Count \ &H100
+        Bytes(2) = Bytes.Count Mod &H100
+        Dim Frame() As Byte = Bytes.ToArray()
+        Frame(Frame.Length - 2) = Checksum(Frame)
+        Return Frame
+    End Function
+
+    ''' <summary>The XOR of bytes 1 to length-3, which a frame carries at length-2.</summary>
+    Public Shared Function Checksum(ByVal Frame() As Byte) As Byte
+        Return Frame.Skip(1).Take(Frame.Length - 3).Aggregate(Function(A, B) A Xor B)
     End Function
 
     ''' <summary>

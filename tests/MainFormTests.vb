@@ -130,7 +130,7 @@ Public Class MainFormTests
         Assert.Equal(New Byte() {2, 0, 14, &HFF, &HEE, &H20}, Frame.Take(6))
         Dim Sent As New Date(2000 + Frame(6), Frame(7), Frame(8), Frame(9), Frame(10), Frame(11))
         Assert.InRange(Sent, Before, Now)
-        Assert.Equal(Frame.Skip(1).Take(11).Aggregate(Function(A, B) A Xor B), Frame(12))
+        Assert.Equal(Line.Checksum(Frame), Frame(Frame.Length - 2))
     End Sub
 
     <Fact>
@@ -155,7 +155,7 @@ Public Class MainFormTests
             Click("SetUnit" & Command.ToString("X") & "Btn")
             Dim Frame() As Byte = L.Take(18)
             Assert.Equal(New Byte() {2, 0, 18, &HFF, &HEE, Command, 0, 2, 0, 0, 1, &H2C, 0, 0, 0, 7}, Frame.Take(16))
-            Assert.Equal(Frame.Skip(1).Take(15).Aggregate(Function(A, B) A Xor B), Frame(16))
+            Assert.Equal(Line.Checksum(Frame), Frame(Frame.Length - 2))
         Next
     End Sub
 
@@ -170,7 +170,7 @@ Public Class MainFormTests
             Click("SetAdd" & Command.ToString("X") & "Btn")
             Dim Frame() As Byte = L.Take(15)
             Assert.Equal(New Byte() {2, 0, 15, &HFF, &HEE, Command, 1, 2, 0, 3, 1, 2, 255}, Frame.Take(13))
-            Assert.Equal(Frame.Skip(1).Take(12).Aggregate(Function(A, B) A Xor B), Frame(13))
+            Assert.Equal(Line.Checksum(Frame), Frame(Frame.Length - 2))
         Next
     End Sub
 
@@ -223,7 +223,7 @@ Public Class MainFormTests
             Dots(0) = &H81
             Dots(9) = &H80
             Assert.Equal(Dots, Frame.Skip(14).Take(128))
-            Assert.Equal(Frame.Skip(1).Take(141).Aggregate(Function(A, B) A Xor B), Frame(142))
+            Assert.Equal(Line.Checksum(Frame), Frame(Frame.Length - 2))
         Next
         Dim Whole As New Bitmap(256, 64)
         Whole.SetPixel(255, 63, Color.Red)
@@ -251,7 +251,7 @@ Public Class MainFormTests
         Assert.Equal(4104, Saved.Length)
         Assert.Equal(New Byte() {2, &H10, 8, &HFF, 5, &H89}, Saved.Take(6))
         Assert.Equal(Data, Saved.Skip(6).Take(4096))
-        Assert.Equal(Saved.Skip(1).Take(4101).Aggregate(Function(A, B) A Xor B), Saved(4102))
+        Assert.Equal(Line.Checksum(Saved), Saved(Saved.Length - 2))
     End Sub
 
     <Fact>
