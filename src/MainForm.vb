@@ -153,7 +153,7 @@ Public Class MainForm
                         End If
                         ' Each value is four bytes, big-endian, starting at byte 8, so 00 00 01 2C
                         ' reads as 300.
-                        TimeCount = RxBuf(i * 4 + 8) * &H1000000 + RxBuf(i * 4 + 9) * &H10000 + RxBuf(i * 4 + 10) * &H100 + RxBuf(i * 4 + 11)
+                        TimeCount = RxBuf(i * 4 + 8) * &H1000000L + RxBuf(i * 4 + 9) * &H10000 + RxBuf(i * 4 + 10) * &H100 + RxBuf(i * 4 + 11)
                         ' Controls(0) is TextBox10, the top box, because it was added to the group
                         ' box first.
                         ValGroupBox.Controls(i).Text = TimeCount.ToString
@@ -167,13 +167,14 @@ Public Class MainForm
                         VerifyVal = VerifyVal Xor RxBuf(i)
                     Next i
                     RxBuf(RsCn - 2) = VerifyVal
-                    CfgSaveFileDialog.ShowDialog()
-                    Dim File As String
-                    File = CfgSaveFileDialog.FileName
-                    ' All 4104 bytes of RxBuf are written, not only RsCn, so the file always has
-                    ' the size SetCfgSub sends.
-                    My.Computer.FileSystem.WriteAllBytes(File & ".ZaldarenCfg", RxBuf, False)
-                    ToolStripStatusLabel2.Text = "获取成功~！"
+                    If (CfgSaveFileDialog.ShowDialog() = DialogResult.OK) Then
+                        Dim File As String
+                        File = CfgSaveFileDialog.FileName
+                        ' All 4104 bytes of RxBuf are written, not only RsCn, so the file always has
+                        ' the size SetCfgSub sends.
+                        My.Computer.FileSystem.WriteAllBytes(File & ".ZaldarenCfg", RxBuf, False)
+                        ToolStripStatusLabel2.Text = "获取成功~！"
+                    End If
                 Case Else
                     ToolStripStatusLabel2.Text = " 无有效命令的完整数据包 "
             End Select
@@ -529,13 +530,21 @@ Public Class MainForm
         Dim m_Graphic As Graphics = Graphics.FromImage(MyBitmap)
         Dim Brush As SolidBrush = New SolidBrush(System.Drawing.Color.Red)
         m_Graphic.DrawString(DotTextBox.Text, DotFontDialog.Font, Brush, -3, 0)
+        Dim OldImage As Image = DotPictureBox.Image
         DotPictureBox.Image = MyBitmap
+        If (OldImage IsNot Nothing) Then
+            OldImage.Dispose()
+        End If
+        Brush.Dispose()
         m_Graphic.Dispose()
     End Sub
 
     Private Sub DotPicBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DotPicBtn.Click
         DotOpenFileDialog.Filter = "图片文件 (*.jpg)|*.jpg|所有文件(*.*)|*.*"
-        DotOpenFileDialog.ShowDialog()
+        ' A cancelled dialog keeps the last file name, which is not loaded again.
+        If (DotOpenFileDialog.ShowDialog() <> DialogResult.OK) Then
+            Exit Sub
+        End If
         Dim curPath As String = DotOpenFileDialog.FileName
         If System.IO.File.Exists(curPath) Then
             DotPictureBox.Image = Bitmap.FromFile(curPath)
@@ -774,7 +783,10 @@ Public Class MainForm
 
     Private Sub SetCfgBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetCfgBtn.Click
         DotOpenFileDialog.Filter = "看板结构配置文件 (*.ZaldarenCfg)|*.ZaldarenCfg|所有文件(*.*)|*.*"
-        DotOpenFileDialog.ShowDialog()
+        ' A cancelled dialog keeps the last file name, which is not sent again.
+        If (DotOpenFileDialog.ShowDialog() <> DialogResult.OK) Then
+            Exit Sub
+        End If
         Dim CfgFileName As String
         CfgFileName = DotOpenFileDialog.FileName
         If System.IO.File.Exists(CfgFileName) Then

@@ -111,14 +111,14 @@ Public Class Line
 
     ''' <summary>
     ''' Answers the dialog that the form has open as a user would: a file name typed, then the
-    ''' accepting button. Gives back a message box's text.
+    ''' accepting button, or Cancel. Gives back a message box's text.
     ''' </summary>
-    Public Function Answer(Optional ByVal FileName As String = Nothing, Optional ByVal Seconds As Integer = 10) As String
+    Public Function Answer(Optional ByVal FileName As String = Nothing, Optional ByVal Seconds As Integer = 10, Optional ByVal Cancel As Boolean = False) As String
         WaitFor(Function() Application.OpenForms.Cast(Of Form).Any(Function(F) Not TypeOf F Is MainForm), Seconds)
         Return Run(Function()
                        Dim Dialog As Form = Application.OpenForms.Cast(Of Form).Last(Function(F) Not TypeOf F Is MainForm)
                        If FileName IsNot Nothing Then Dialog.ActiveControl.Text = FileName
-                       Dialog.Controls.OfType(Of Button).First(Function(B) {"OK", "Save", "Open"}.Contains(B.Text)).PerformClick()
+                       Dialog.Controls.OfType(Of Button).First(Function(B) If(Cancel, {"Cancel"}, {"OK", "Save", "Open"}).Contains(B.Text)).PerformClick()
                        Dim Text = Dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                        Return If(Text Is Nothing, Nothing, CStr(Text.GetValue(Dialog)))
                    End Function)

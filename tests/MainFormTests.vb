@@ -144,6 +144,8 @@ Public Class MainFormTests
         Assert.Equal("7", Text("TextBox9"))
         Assert.Equal("65536", Text("TextBox8"))
         Assert.Equal("0", Text("TextBox7"))
+        L.Send(Line.Reply(1, &H30, 2, 1, &H80, 0, 0, 0))
+        L.WaitFor(Function() Text("TextBox10") = "2147483648")
     End Sub
 
     <Fact>
@@ -193,6 +195,10 @@ Public Class MainFormTests
         L.Answer(Picture)
         L.WaitFor(Function() CType(Find("DotPictureBox"), PictureBox).Image.Size = New Size(64, 16))
         Assert.Equal(Color.Red.ToArgb, L.Run(Function() CType(CType(Find("DotPictureBox"), PictureBox).Image, Bitmap).GetPixel(3, 2).ToArgb))
+        Click("DotTxtBtn")
+        Click("DotPicBtn")
+        L.Answer(Cancel:=True)
+        Assert.Equal(New Size(256, 64), L.Run(Function() CType(Find("DotPictureBox"), PictureBox).Image.Size))
     End Sub
 
     <Fact>
@@ -252,6 +258,12 @@ Public Class MainFormTests
         Assert.Equal(New Byte() {2, &H10, 8, &HFF, 5, &H89}, Saved.Take(6))
         Assert.Equal(Data, Saved.Skip(6).Take(4096))
         Assert.Equal(Line.Checksum(Saved), Saved(Saved.Length - 2))
+        Click("GetCfgBtn")
+        L.Take(9)
+        L.Send(Line.Reply(5, &H89, 1))
+        L.Answer(Cancel:=True)
+        Assert.Equal("正在获取配置数据，请稍后...", Status(2).Text)
+        Assert.Equal(Saved, File.ReadAllBytes(L.Dir & "/saved.ZaldarenCfg"))
     End Sub
 
     <Fact>
@@ -263,6 +275,10 @@ Public Class MainFormTests
         L.Answer(L.Dir & "/board.ZaldarenCfg")
         Assert.Equal(Cfg, L.Take(4104))
         L.WaitFor(Function() Status(2).Text = "配置数据下载结束~！")
+        Click("SetCfgBtn")
+        L.Answer(Cancel:=True)
+        Thread.Sleep(300)
+        Assert.Equal(0, L.Received.Count)
     End Sub
 
     <Fact>
