@@ -114,7 +114,7 @@ Public Class MainForm
     Private Sub RxSub(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim i As Integer
         Dim VerifyVal, Len, ChsVal As Byte
-        Dim TimeCount&
+        Dim UnitVal&
 
         VerifyVal = 0
         ' The checksum is the XOR of bytes 1 through length-3. That covers everything between the
@@ -153,10 +153,10 @@ Public Class MainForm
                         End If
                         ' Each value is four bytes, big-endian, starting at byte 8, so 00 00 01 2C
                         ' reads as 300.
-                        TimeCount = RxBuf(i * 4 + 8) * &H1000000L + RxBuf(i * 4 + 9) * &H10000 + RxBuf(i * 4 + 10) * &H100 + RxBuf(i * 4 + 11)
+                        UnitVal = RxBuf(i * 4 + 8) * &H1000000L + RxBuf(i * 4 + 9) * &H10000 + RxBuf(i * 4 + 10) * &H100 + RxBuf(i * 4 + 11)
                         ' Controls(0) is TextBox10, the top box, because it was added to the group
                         ' box first.
-                        ValGroupBox.Controls(i).Text = TimeCount.ToString
+                        ValGroupBox.Controls(i).Text = UnitVal.ToString
                     Next
                 Case &H89
                     ' Byte 3 is overwritten with &HFF and the checksum recomputed, so the saved
@@ -395,7 +395,7 @@ Public Class MainForm
         Dim i As Integer
         Dim TxLen As Integer
         Dim Txbuf() As Byte
-        Dim TimeCount As Long
+        Dim UnitVal As Long
         Dim VerifyVal As Byte
         UnitStB = UnitStTextBox.Text
         UnitNumB = UnitNumTextBox.Text
@@ -414,14 +414,14 @@ Public Class MainForm
         ' UnitNum may not exceed 10, the number of value boxes. Values are split big-endian, so
         ' 300 becomes 00 00 01 2C at bytes 8 to 11.
         For i = 0 To UnitNumB - 1
-            TimeCount = Val(ValGroupBox.Controls(i).Text)
-            Txbuf(4 * i + 11) = TimeCount Mod &H100
-            TimeCount = TimeCount \ &H100
-            Txbuf(4 * i + 10) = TimeCount Mod &H100
-            TimeCount = TimeCount \ &H100
-            Txbuf(4 * i + 9) = TimeCount Mod &H100
-            TimeCount = TimeCount \ &H100
-            Txbuf(4 * i + 8) = TimeCount Mod &H100
+            UnitVal = Val(ValGroupBox.Controls(i).Text)
+            Txbuf(4 * i + 11) = UnitVal Mod &H100
+            UnitVal = UnitVal \ &H100
+            Txbuf(4 * i + 10) = UnitVal Mod &H100
+            UnitVal = UnitVal \ &H100
+            Txbuf(4 * i + 9) = UnitVal Mod &H100
+            UnitVal = UnitVal \ &H100
+            Txbuf(4 * i + 8) = UnitVal Mod &H100
         Next
         VerifyVal = 0
         For i = 1 To TxLen - 3
