@@ -113,7 +113,7 @@ Public Class MainForm
     End Sub
     Private Sub RxSub(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim i As Integer
-        Dim VerifyVal, Len, ChsVal As Byte
+        Dim VerifyVal, Len As Byte
         Dim UnitVal&
 
         VerifyVal = 0
@@ -143,7 +143,6 @@ Public Class MainForm
                     End If
                     LedIDText.Text = RxBuf(6)
                 Case &H30 '&H02,设置数据，返回0x30
-                    ChsVal = RxBuf(6)
                     Len = RxBuf(7)
                     For i = 0 To Len - 1
                         ' Stops at the number of value boxes, or when the next four bytes would
@@ -168,11 +167,9 @@ Public Class MainForm
                     Next i
                     RxBuf(RsCn - 2) = VerifyVal
                     If (CfgSaveFileDialog.ShowDialog() = DialogResult.OK) Then
-                        Dim File As String
-                        File = CfgSaveFileDialog.FileName
                         ' All 4104 bytes of RxBuf are written, not only RsCn, so the file always has
                         ' the size SetCfgSub sends.
-                        My.Computer.FileSystem.WriteAllBytes(File & ".ZaldarenCfg", RxBuf, False)
+                        My.Computer.FileSystem.WriteAllBytes(CfgSaveFileDialog.FileName & ".ZaldarenCfg", RxBuf, False)
                         ToolStripStatusLabel2.Text = "获取成功~！"
                     End If
                 Case Else
@@ -352,14 +349,10 @@ Public Class MainForm
 
     '参数1：起始地址，参数2：长度
     Private Sub GetUnitVal(ByVal LedId As Byte, ByVal UnitSt As Byte, ByVal UnitNum As Byte)
-        Dim UnitNumB As Byte
         Dim i As Integer
         Dim TxLen As Integer
         Dim Txbuf() As Byte
         Dim VerifyVal As Byte
-        Dim UnitStB As Byte
-        UnitStB = UnitSt
-        UnitNumB = UnitNum
         TxLen = 10
         ReDim Txbuf(0 To TxLen - 1)
 
@@ -370,8 +363,8 @@ Public Class MainForm
         Txbuf(3) = LedId
         Txbuf(4) = &HEE
         Txbuf(5) = &H30
-        Txbuf(6) = UnitStB
-        Txbuf(7) = UnitNumB
+        Txbuf(6) = UnitSt
+        Txbuf(7) = UnitNum
         VerifyVal = 0
         For i = 1 To TxLen - 3
             VerifyVal = VerifyVal Xor Txbuf(i)
