@@ -103,9 +103,9 @@ Public Class MainForm
         BytesCn = ZaldarenSerialPort.Read(RxBuf, RsCn, BytesCn)
         RsCn = RsCn + BytesCn
         ' A frame counts as complete only when at least 9 bytes are in, the last byte is 3, the
-        ' count reaches the big-endian length in bytes 1 and 2, and byte 3 is 238 (&HEE). Until
+        ' count reaches the big-endian length in bytes 1 and 2, and byte 3 is &HEE. Until
         ' then bytes keep accumulating across events.
-        If (RsCn > 8 AndAlso RxBuf(RsCn - 1) = 3 AndAlso RsCn >= (RxBuf(1) * &H100 + RxBuf(2)) AndAlso RxBuf(3) = 238) Then
+        If (RsCn > 8 AndAlso RxBuf(RsCn - 1) = 3 AndAlso RsCn >= (RxBuf(1) * &H100 + RxBuf(2)) AndAlso RxBuf(3) = &HEE) Then
             ' DataReceived is raised on a worker thread, so parsing and the UI updates are
             ' marshalled to the form's thread with Invoke.
             Invoke(New EventHandler(AddressOf RxSub))
