@@ -336,9 +336,9 @@ Public Class MainForm
         Dim CfgLen As Integer
         Dim BytesBuf() As Byte
         BytesBuf = My.Computer.FileSystem.ReadAllBytes(CfgFileName)
-        ' Exactly 4104 bytes are sent unchanged. A file shorter than that makes Write throw, which
-        ' the Catch reports.
-        CfgLen = 4104
+        ' Exactly one configuration frame, the 4104 bytes RxBuf holds, is sent unchanged. A file
+        ' shorter than that makes Write throw, which the Catch reports.
+        CfgLen = RxBuf.Length
         Try
             ZaldarenSerialPort.Write(BytesBuf, 0, CfgLen)
         Catch ex As Exception
